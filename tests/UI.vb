@@ -1,0 +1,95 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Test helper: shows a Form1 on the real display, calls its handlers, and answers the modal
+''' dialogs they open from a Timer, one queued answer per dialog: a DialogResult for a message box,
+''' a String for the file name of a file dialog.
+''' </summary>
+Public Class UI
+    Implements IDisposable
+
+    Public Shared ReadOnly Registry As String = Path.Combine(Path.GetTempPath(), "kfu-tests-registry")
+    Public Form As Form1
+    ''' <summary>The text and caption of each message box that was answered.</summary>
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Object)
+    Private WithEvents Ticker As New Timer With {.Interval = 50}
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Registry)
+        Environment.CurrentDirectory = Path.GetDirectoryName(GetType(UI).Assembly.Location)
+    End Sub
+
+    ''' <summary>Shows a new Form1; answers are for the dialogs of its start.</summary>
+    Public Sub New(ParamArray startAnswers As Object())
+        Queue(startAnswers)
+        Form = New Form1()
+        Form.Show()
+        Pump()
+    End Sub
+
+    Private Sub Queue(items As Object())
+        For Each item In items
+            Answers.Enqueue(item)
+        Next
+        Ticker.Start()
+    End Sub
+
+    ''' <summary>Calls Form1's handler by name, with the control its name starts with as sender.</summary>
+    Public Sub Click(handler As String, ParamArray dialogAnswers As Object())
+        Queue(dialogAnswers)
+        Dim found = Form.Controls.Find(handler.Substring(0, handler.IndexOf("_"c)), True)
+        Dim sender As Object = If(found.Length > 0, found(0), CObj(Form))
+        Dim method = GetType(Form1).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        Dim args As EventArgs = If(method.GetParameters()(1).ParameterType Is GetType(MouseEventArgs),
+                                   New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0), EventArgs.Empty)
+        method.Invoke(Form, {sender, args})
+        Pump()
+        Assert.Empty(Answers)
+    End Sub
+
+    Public Shared Sub Pump()
+        For i = 1 To 20
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+        If Answers.Count = 0 Then Return
+        For Each open As Form In Application.OpenForms
+            If open.GetType().Name = "MessageBoxForm" AndAlso TypeOf Answers.Peek() Is DialogResult Then
+                Messages.Add(CStr(Field(open, "msgbox_text")) & " / " & open.Text)
+                open.DialogResult = CType(Answers.Dequeue(), DialogResult)
+                Return
+            End If
+        Next
+        If TypeOf Answers.Peek() Is String Then
+            For Each dialog As FileDialog In {Form.OpenFileDialog1, CType(Form.SaveFileDialog1, FileDialog)}
+                Dim box = CType(Field(dialog, "fileNameComboBox"), Control)
+                If box IsNot Nothing AndAlso box.Visible AndAlso box.FindForm() IsNot Nothing AndAlso box.FindForm().Visible Then
+                    box.Text = CStr(Answers.Dequeue())
+                    CType(Field(dialog, "openSaveButton"), Button).PerformClick()
+                    Return
+                End If
+            Next
+        End If
+    End Sub
+
+    Private Shared Function Field(target As Object, name As String) As Object
+        Dim t = target.GetType()
+        While t IsNot Nothing
+            Dim f = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic)
+            If f IsNot Nothing Then Return f.GetValue(target)
+            t = t.BaseType
+        End While
+        Return Nothing
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+        If Not Form.IsDisposed Then Form.Dispose()
+        Pump()
+    End Sub
+End Class
