@@ -42,10 +42,10 @@ Public Class Form1
     End Function
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
-        ' A trailing backslash is needed because file names are appended to TEMP with plain string
+        ' A trailing separator is needed because file names are appended to TEMP with plain string
         ' concatenation.
-        If TEMP.Substring(TEMP.Length - 1) <> "\" Then
-            TEMP = TEMP + "\"
+        If TEMP.Substring(TEMP.Length - 1) <> Path.DirectorySeparatorChar Then
+            TEMP = TEMP + Path.DirectorySeparatorChar
         End If
 
         Panel1.Visible = False
@@ -327,7 +327,8 @@ Public Class Form1
     End Sub
 
     Private Sub tbCustomFileName_Validated(sender As Object, e As System.EventArgs) Handles tbCustomFileName.Validated
-        If IsValidFilename(tbCustomFileName.Text) Then
+        ' Mono also validates this box when the form closes, before any file is open.
+        If IsValidFilename(tbCustomFileName.Text) And Panel2.Enabled Then
             tbOutputFile.Text = CStr(GetActualValues())
         End If
     End Sub
@@ -344,7 +345,8 @@ Public Class Form1
     End Sub
 
     Private Sub tbCustomFileExtension_Validated(sender As Object, e As System.EventArgs) Handles tbCustomFileExtension.Validated
-        If IsValidFilename(tbCustomFileExtension.Text) Then
+        ' Mono also validates this box when the form closes, before any file is open.
+        If IsValidFilename(tbCustomFileExtension.Text) And Panel2.Enabled Then
             tbOutputFile.Text = CStr(GetActualValues())
         End If
     End Sub
@@ -365,8 +367,8 @@ Public Class Form1
                 End If
             Else
                 ' Add command line arguments and convert multi kaps
-                If FullPath.Substring(FullPath.Length - 1) <> "\" Then
-                    FullPath = FullPath + "\"
+                If FullPath.Substring(FullPath.Length - 1) <> Path.DirectorySeparatorChar Then
+                    FullPath = FullPath + Path.DirectorySeparatorChar
                 End If
                 KFU_PGB.ProgressBar1.Maximum = cobMCC.Items.Count - 1
                 KFU_PGB.lbType.Text = GetString("String19")
@@ -406,7 +408,7 @@ Public Class Form1
         Dim CmdLine As New Process
         ' This is a relative path, so it resolves against the current working directory and not
         ' against the executable's folder.
-        CmdLine.StartInfo.FileName = "Resources\mc2bsbh.exe"
+        CmdLine.StartInfo.FileName = "Resources" & Path.DirectorySeparatorChar & "mc2bsbh.exe"
         CmdLine.StartInfo.Arguments = arg
         CmdLine.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         CmdLine.StartInfo.CreateNoWindow = True
@@ -519,8 +521,8 @@ Public Class Form1
         If chkbCustomPath.Checked And tbCustomPath.Text IsNot Nothing Then
             FullPath = tbCustomPath.Text
         End If
-        If Not FullPath.Substring(FullPath.Length - 1) = "\" Then
-            FullPath = FullPath + "\"
+        If Not FullPath.Substring(FullPath.Length - 1) = Path.DirectorySeparatorChar Then
+            FullPath = FullPath + Path.DirectorySeparatorChar
         End If
         ' With several charts and no custom name, the output name follows the selected combo
         ' entry, which may be the placeholder at index 0.
@@ -567,10 +569,10 @@ Public Class Form1
                     ClearPanKap()
                     Dim filename As String = .FileName
                     Dim FullPathSafe As String = Path.GetDirectoryName(filename)
-                    If FullPathSafe.Substring(FullPathSafe.Length - 1) <> "\" Then
-                        FullPathSafe = FullPathSafe + "\"
+                    If FullPathSafe.Substring(FullPathSafe.Length - 1) <> Path.DirectorySeparatorChar Then
+                        FullPathSafe = FullPathSafe + Path.DirectorySeparatorChar
                     End If
-                    ' The calibration folder, with a trailing backslash, is kept in the group box
+                    ' The calibration folder, with a trailing separator, is kept in the group box
                     ' Tag. TryAutoLoadImage prepends it to the image filenames.
                     grpbCalFileKap.Tag = FullPathSafe
                     Dim FileExtensionIdx As Integer = .FilterIndex
@@ -784,7 +786,7 @@ Public Class Form1
         Dim Gmprocess As New Process
         Dim arg As String = " identify -verbose "
         arg = arg + """" + filename + """"
-        Gmprocess.StartInfo.FileName = """" + GMPath + "\" + "gm.exe" + """"
+        Gmprocess.StartInfo.FileName = Path.Combine(GMPath, "gm.exe")
         Gmprocess.StartInfo.Arguments = arg
         Gmprocess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         Gmprocess.StartInfo.CreateNoWindow = True
@@ -829,7 +831,7 @@ Public Class Form1
         Dim convertformat As String
         Dim arg As String = " identify -format %k "
         arg = arg + """" + filename + """"
-        Gmprocess.StartInfo.FileName = """" + GMPath + "\" + "gm.exe" + """"
+        Gmprocess.StartInfo.FileName = Path.Combine(GMPath, "gm.exe")
         Gmprocess.StartInfo.Arguments = arg
         Gmprocess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         Gmprocess.StartInfo.CreateNoWindow = True
@@ -918,8 +920,8 @@ Public Class Form1
                     KFU_PGB.Focus()
                     Dim TMP_CHARTCALFILE = tbHeaderFile.Text
                     Dim TMP_KAPSAVEPATH As String = Path.GetDirectoryName(kapfilename)
-                    If TMP_KAPSAVEPATH.Substring(TMP_KAPSAVEPATH.Length - 1) <> "\" Then
-                        TMP_KAPSAVEPATH = TMP_KAPSAVEPATH + "\"
+                    If TMP_KAPSAVEPATH.Substring(TMP_KAPSAVEPATH.Length - 1) <> Path.DirectorySeparatorChar Then
+                        TMP_KAPSAVEPATH = TMP_KAPSAVEPATH + Path.DirectorySeparatorChar
                     End If
                     Dim TMP_KAPFILE As String = Path.GetFullPath(kapfilename)
                     Dim TMP_HDRFILE As String = Path.GetFullPath(tbHeaderFile.Text)
@@ -1033,7 +1035,7 @@ Public Class Form1
 
     Public Function MC2BSB(ByVal arg As String)
         Dim CmdLine As New Process
-        CmdLine.StartInfo.FileName = "Resources\mc2bsbh.exe"
+        CmdLine.StartInfo.FileName = "Resources" & Path.DirectorySeparatorChar & "mc2bsbh.exe"
         CmdLine.StartInfo.Arguments = arg
         CmdLine.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         CmdLine.StartInfo.CreateNoWindow = True
@@ -1058,7 +1060,7 @@ Public Class Form1
 
     Public Function ConvertImageGM(ByVal arg As String)
         Dim GM As New Process
-        GM.StartInfo.FileName = """" + GMPath + "\gm.exe" + """"
+        GM.StartInfo.FileName = Path.Combine(GMPath, "gm.exe")
         GM.StartInfo.Arguments = arg
         GM.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         GM.StartInfo.CreateNoWindow = True
@@ -1086,7 +1088,7 @@ Public Class Form1
 
     Public Function TIF2BSB(ByVal arg As String)
         Dim CmdLine As New Process
-        CmdLine.StartInfo.FileName = "Resources\tif2bsb.exe"
+        CmdLine.StartInfo.FileName = "Resources" & Path.DirectorySeparatorChar & "tif2bsb.exe"
         CmdLine.StartInfo.Arguments = arg
         CmdLine.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         CmdLine.StartInfo.CreateNoWindow = True
@@ -1113,7 +1115,7 @@ Public Class Form1
 
     Public Function BSB2TIF(ByVal arg As String)
         Dim CmdLine As New Process
-        CmdLine.StartInfo.FileName = "Resources\bsb2tif.exe"
+        CmdLine.StartInfo.FileName = "Resources" & Path.DirectorySeparatorChar & "bsb2tif.exe"
         CmdLine.StartInfo.Arguments = arg
         CmdLine.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         CmdLine.StartInfo.CreateNoWindow = True
@@ -1140,7 +1142,7 @@ Public Class Form1
 
     Public Function BSB2PNG(ByVal arg As String)
         Dim CmdLine As New Process
-        CmdLine.StartInfo.FileName = "Resources\bsb2png.exe"
+        CmdLine.StartInfo.FileName = "Resources" & Path.DirectorySeparatorChar & "bsb2png.exe"
         CmdLine.StartInfo.Arguments = arg
         CmdLine.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         CmdLine.StartInfo.CreateNoWindow = True
@@ -1167,7 +1169,7 @@ Public Class Form1
 
     Public Function BSBFix(ByVal arg As String)
         Dim CmdLine As New Process
-        CmdLine.StartInfo.FileName = "Resources\bsbfix.exe"
+        CmdLine.StartInfo.FileName = "Resources" & Path.DirectorySeparatorChar & "bsbfix.exe"
         CmdLine.StartInfo.Arguments = arg
         CmdLine.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
         CmdLine.StartInfo.CreateNoWindow = True

@@ -14,7 +14,7 @@ Module KFU_Header
             Dim binPath As String = regKey.GetValue("BinPath", "not found")
             regKey.Close()
 
-            If IO.File.Exists(binPath & "\gm.exe") Then
+            If IO.File.Exists(IO.Path.Combine(binPath, "gm.exe")) Then
                 gm_path = binPath
             End If
 

@@ -1,7 +1,7 @@
 Public Class StartTests
 
     Public Sub New()
-        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\GraphicsMagick", False)
+        UI.ForgetGraphicsMagick()
     End Sub
 
     <Fact>

@@ -14,6 +14,8 @@ Public Class UI
     Public Form As Form1
     ''' <summary>The text and caption of each message box that was answered.</summary>
     Public ReadOnly Messages As New List(Of String)
+    ''' <summary>Exceptions that reached the message loop: Mono validates every box when a form closes.</summary>
+    Public ReadOnly Errors As New List(Of Exception)
     Private ReadOnly Answers As New Queue(Of Object)
     Private WithEvents Ticker As New Timer With {.Interval = 50}
 
@@ -22,9 +24,15 @@ Public Class UI
         Environment.CurrentDirectory = Path.GetDirectoryName(GetType(UI).Assembly.Location)
     End Sub
 
+''' <summary>Removes GraphicsMagick from the tests' own registry.</summary>
+    Public Shared Sub ForgetGraphicsMagick()
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\GraphicsMagick", False)
+    End Sub
+
     ''' <summary>Shows a new Form1; answers are for the dialogs of its start.</summary>
     Public Sub New(ParamArray startAnswers As Object())
         Queue(startAnswers)
+        AddHandler Application.ThreadException, AddressOf OnError
         Form = New Form1()
         Form.Show()
         Pump()
@@ -87,8 +95,13 @@ Public Class UI
         Return Nothing
     End Function
 
+    Private Sub OnError(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        Errors.Add(e.Exception)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Ticker.Stop()
+        RemoveHandler Application.ThreadException, AddressOf OnError
         If Not Form.IsDisposed Then Form.Dispose()
         Pump()
     End Sub
