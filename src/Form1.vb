@@ -385,7 +385,7 @@ Public Class Form1
                     cobMCC.SelectedIndex = i
                     Dim overwrite As Boolean = OverwriteExistingFile(FullPath & cobMCC.SelectedItem.ToString & "." + Extension)
                     If overwrite Then
-                        ConvertAllCustomStyle(CmdLineArgs & " -o """ & FullPath & cobMCC.SelectedItem.ToString & "." + Extension & """")
+                        ConvertAllCustomStyle(CmdLineArgs & " -s " & cobMCC.SelectedItem.ToString & " -o """ & FullPath & cobMCC.SelectedItem.ToString & "." + Extension & """")
                     End If
                 Next
                 HideProgressBar()

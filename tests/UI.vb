@@ -4,7 +4,8 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Test helper: shows a Form1 on the real display, calls its handlers, and answers the modal
-''' dialogs they open from a Timer, one queued answer per dialog: a DialogResult for a message box,
+''' dialogs they open from a Timer, one queued answer per dialog: a DialogResult for a message box
+''' or a folder dialog,
 ''' a String for the file name of a file dialog.
 ''' </summary>
 Public Class UI
@@ -21,7 +22,7 @@ Public Class UI
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Registry)
-        Environment.CurrentDirectory = Path.GetDirectoryName(GetType(UI).Assembly.Location)
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
     End Sub
 
 ''' <summary>Removes GraphicsMagick from the tests' own registry.</summary>
@@ -51,8 +52,8 @@ Public Class UI
         Dim found = Form.Controls.Find(handler.Substring(0, handler.IndexOf("_"c)), True)
         Dim sender As Object = If(found.Length > 0, found(0), CObj(Form))
         Dim method = GetType(Form1).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-        Dim args As EventArgs = If(method.GetParameters()(1).ParameterType Is GetType(MouseEventArgs),
-                                   New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0), EventArgs.Empty)
+        Dim type = method.GetParameters()(1).ParameterType
+        Dim args = If(type Is GetType(MouseEventArgs), New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0), Activator.CreateInstance(type))
         method.Invoke(Form, {sender, args})
         Pump()
         Assert.Empty(Answers)
@@ -67,7 +68,7 @@ Public Class UI
     Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
         If Answers.Count = 0 Then Return
         For Each open As Form In Application.OpenForms
-            If open.GetType().Name = "MessageBoxForm" AndAlso TypeOf Answers.Peek() Is DialogResult Then
+            If open.Modal AndAlso open IsNot Form AndAlso TypeOf Answers.Peek() Is DialogResult Then
                 Messages.Add(CStr(Field(open, "msgbox_text")) & " / " & open.Text)
                 open.DialogResult = CType(Answers.Dequeue(), DialogResult)
                 Return
