@@ -1019,6 +1019,7 @@ Public Class Form1
                     '' Restore mouse cursor and enable formular
                     Me.Cursor = Cursors.Default
                     Me.Enabled = True
+                    HideProgressBar()
                 End If
             Catch ex As Exception
                 '' Restore mouse cursor and enable formular

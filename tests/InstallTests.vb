@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 Public Class InstallTests
 
     Public Sub New()
@@ -27,7 +25,7 @@ Public Class InstallTests
     <Fact>
     Public Sub ARegisteredFolderWithoutGmExeCountsAsMissing()
         Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kfu-no-gm")).FullName
-        Registry.LocalMachine.CreateSubKey("SOFTWARE\GraphicsMagick\Current").SetValue("BinPath", folder)
+        UI.Register(folder)
         Assert.Equal("", KFU_Header.SearchGraphicsMagick())
     End Sub
 End Class

@@ -18,7 +18,8 @@ Public Class UI
     ''' <summary>Exceptions that reached the message loop: Mono validates every box when a form closes.</summary>
     Public ReadOnly Errors As New List(Of Exception)
     Private ReadOnly Answers As New Queue(Of Object)
-    Private WithEvents Ticker As New Timer With {.Interval = 50}
+    Private Settling As Form
+    Private WithEvents Ticker As New Timer With {.Interval = 50, .Enabled = True}
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", Registry)
@@ -28,6 +29,20 @@ Public Class UI
 ''' <summary>Removes GraphicsMagick from the tests' own registry.</summary>
     Public Shared Sub ForgetGraphicsMagick()
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\GraphicsMagick", False)
+    End Sub
+
+    ''' <summary>Registers a gm.exe stand-in (the stubs program, here under a tool's name) in the tests' registry.</summary>
+    Public Shared Sub InstallGraphicsMagick()
+        Dim folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kfu-tests-gm")).FullName
+        File.Copy(Path.Combine("Resources", "bsbfix.exe"), Path.Combine(folder, "gm.exe"), True)
+        Register(folder)
+    End Sub
+
+    ''' <summary>Registers BinPath; Mono writes a key's values to its file when the key is closed.</summary>
+    Public Shared Sub Register(folder As String)
+        Using key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\GraphicsMagick\Current")
+            key.SetValue("BinPath", folder)
+        End Using
     End Sub
 
     ''' <summary>Shows a new Form1; answers are for the dialogs of its start.</summary>
@@ -43,7 +58,6 @@ Public Class UI
         For Each item In items
             Answers.Enqueue(item)
         Next
-        Ticker.Start()
     End Sub
 
     ''' <summary>Calls Form1's handler by name, with the control its name starts with as sender.</summary>
@@ -57,6 +71,7 @@ Public Class UI
         method.Invoke(Form, {sender, args})
         Pump()
         Assert.Empty(Answers)
+        Assert.DoesNotContain(Messages, Function(m) m.StartsWith("unexpected: "))
     End Sub
 
     Public Shared Sub Pump()
@@ -66,24 +81,31 @@ Public Class UI
     End Sub
 
     Private Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
-        If Answers.Count = 0 Then Return
         For Each open As Form In Application.OpenForms
-            If open.Modal AndAlso open IsNot Form AndAlso TypeOf Answers.Peek() Is DialogResult Then
-                Messages.Add(CStr(Field(open, "msgbox_text")) & " / " & open.Text)
-                open.DialogResult = CType(Answers.Dequeue(), DialogResult)
+            If open.Modal AndAlso open IsNot Form AndAlso (Answers.Count = 0 OrElse TypeOf Answers.Peek() Is DialogResult) Then
+                ' A dialog that no answer waits for is cancelled, so that a test fails instead of hanging.
+                Messages.Add(If(Answers.Count = 0, "unexpected: ", "") & CStr(Field(open, "msgbox_text")) & " / " & open.Text)
+                open.DialogResult = If(Answers.Count = 0, DialogResult.Cancel, CType(Answers.Dequeue(), DialogResult))
                 Return
             End If
         Next
-        If TypeOf Answers.Peek() Is String Then
-            For Each dialog As FileDialog In {Form.OpenFileDialog1, CType(Form.SaveFileDialog1, FileDialog)}
-                Dim box = CType(Field(dialog, "fileNameComboBox"), Control)
-                If box IsNot Nothing AndAlso box.Visible AndAlso box.FindForm() IsNot Nothing AndAlso box.FindForm().Visible Then
-                    box.Text = CStr(Answers.Dequeue())
-                    CType(Field(dialog, "openSaveButton"), Button).PerformClick()
-                    Return
-                End If
-            Next
-        End If
+        For Each dialog As FileDialog In {Form.OpenFileDialog1, CType(Form.SaveFileDialog1, FileDialog)}
+            Dim box = CType(Field(dialog, "fileNameComboBox"), Control)
+            Dim shown = If(box?.FindForm(), Nothing)
+            If shown Is Nothing OrElse Not shown.Visible Then Continue For
+            ' A file dialog is answered on the tick after the one that first saw it, once it is laid out.
+            If shown IsNot Settling Then
+                Settling = shown
+            ElseIf Answers.Count = 0 Then
+                Messages.Add("unexpected: " & shown.Text)
+                shown.DialogResult = DialogResult.Cancel
+            ElseIf TypeOf Answers.Peek() Is String Then
+                Settling = Nothing
+                box.Text = CStr(Answers.Dequeue())
+                CType(Field(dialog, "openSaveButton"), Button).PerformClick()
+            End If
+            Return
+        Next
     End Sub
 
     Private Shared Function Field(target As Object, name As String) As Object
