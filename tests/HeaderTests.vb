@@ -1,9 +1,7 @@
 ''' <summary>The BSB header section: calibration in, one header per chart out, through mc2bsbh.</summary>
 Public Class HeaderTests
-    Implements IDisposable
+    Inherits SectionTest
 
-    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kfu-header-" & Guid.NewGuid().ToString("N"))).FullName
-    Private ReadOnly Ui As UI
 
     Public Sub New()
         UI.ForgetGraphicsMagick()
@@ -95,10 +93,5 @@ Public Class HeaderTests
         Assert.Contains("no chart section", Ui.Messages.Single())
         Assert.False(Ui.Form.btnSaveFile.Enabled)
         Assert.Empty(Directory.GetFiles(Folder, "*.hdr"))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.Dispose()
-        Directory.Delete(Folder, True)
     End Sub
 End Class

@@ -1,9 +1,7 @@
 ''' <summary>The KAP file section: calibration or header and an image in, a KAP out.</summary>
 Public Class KapTests
-    Implements IDisposable
+    Inherits SectionTest
 
-    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kfu-kap-" & Guid.NewGuid().ToString("N"))).FullName
-    Private ReadOnly Ui As UI
 
     Public Sub New()
         UI.InstallGraphicsMagick()
@@ -113,10 +111,5 @@ Public Class KapTests
         Ui.Click("btnOpenCal_Click", Path.Combine(Folder, "CHARTCAL.DIR"), DialogResult.OK)
         Assert.Contains("no chart section", Ui.Messages.Single())
         Assert.False(Ui.Form.grpbImgFileKap.Enabled)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.Dispose()
-        Directory.Delete(Folder, True)
     End Sub
 End Class

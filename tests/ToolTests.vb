@@ -1,11 +1,9 @@
 ''' <summary>The Tools section: KAP to TIFF and PNG, and the repair of a KAP's row offsets.</summary>
 Public Class ToolTests
-    Implements IDisposable
+    Inherits SectionTest
 
-    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kfu-tool-" & Guid.NewGuid().ToString("N"))).FullName
     Private ReadOnly Image As String = Path.Combine(Folder, "chart.png")
     Private ReadOnly Kap As String = Path.Combine(Folder, "chart.kap")
-    Private ReadOnly Ui As UI
 
     Public Sub New()
         UI.InstallGraphicsMagick()
@@ -53,10 +51,5 @@ Public Class ToolTests
         Assert.Equal("", Ui.Form.tbToolFixKapFile.Text)
         Assert.False(Ui.Form.btnToolFixBSB.Enabled)
         Assert.Contains("Size is 200, 150", KapTests.Tool("gdalinfo", """" & Kap & """"))
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Ui.Dispose()
-        Directory.Delete(Folder, True)
     End Sub
 End Class

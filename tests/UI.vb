@@ -129,3 +129,16 @@ Public Class UI
         Pump()
     End Sub
 End Class
+
+''' <summary>Base of a section's tests: a Form1 and a folder of their own.</summary>
+Public MustInherit Class SectionTest
+    Implements IDisposable
+
+    Protected ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "kfu-" & Guid.NewGuid().ToString("N"))).FullName
+    Protected Ui As UI
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Dispose()
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
