@@ -20,15 +20,9 @@ Module BsbFix
         Dim p = start + 3
         While offsets.Count < height AndAlso p < bytes.Length
             offsets.Add(p)
-            While p < bytes.Length AndAlso bytes(p) >= &H80
-                p += 1
-            End While
-            p += 1
+            p = SkipNumber(bytes, p)
             While p < bytes.Length AndAlso bytes(p) <> 0
-                While p < bytes.Length AndAlso bytes(p) >= &H80
-                    p += 1
-                End While
-                p += 1
+                p = SkipNumber(bytes, p)
             End While
             p += 1
         End While
@@ -39,12 +33,29 @@ Module BsbFix
 
         Using out As New MemoryStream()
             out.Write(bytes, 0, p)
-            For Each offset In offsets.Concat({p})
-                out.Write({CByte(offset >> 24 And 255), CByte(offset >> 16 And 255), CByte(offset >> 8 And 255), CByte(offset And 255)}, 0, 4)
-            Next
+            WriteRowTable(out, offsets)
             File.WriteAllBytes(kap, out.ToArray())
         End Using
         Console.WriteLine("bsbfix: " & kap & ": " & height & " rows found, table of row offsets rebuilt")
         Return 0
     End Function
+
+    ''' <summary>Returns the position after the number that starts at p.</summary>
+    Private Function SkipNumber(bytes As Byte(), p As Integer) As Integer
+        While p < bytes.Length AndAlso bytes(p) >= &H80
+            p += 1
+        End While
+        Return p + 1
+    End Function
+
+    ''' <summary>
+    ''' Writes the table that ends a KAP at the stream's end: each row's offset, then the table's
+    ''' own offset, each as 4 bytes, high byte first.
+    ''' </summary>
+    Friend Sub WriteRowTable(out As Stream, offsets As List(Of Integer))
+        Dim table = CInt(out.Position)
+        For Each offset In offsets.Concat({table})
+            out.Write({CByte(offset >> 24 And 255), CByte(offset >> 16 And 255), CByte(offset >> 8 And 255), CByte(offset And 255)}, 0, 4)
+        Next
+    End Sub
 End Module

@@ -84,10 +84,7 @@ Module Tif2Bsb
                 End While
                 out.WriteByte(0)
             Next
-            Dim table = CInt(out.Position)
-            For Each offset In offsets.Concat({table})
-                out.Write({CByte(offset >> 24 And 255), CByte(offset >> 16 And 255), CByte(offset >> 8 And 255), CByte(offset And 255)}, 0, 4)
-            Next
+            BsbFix.WriteRowTable(out, offsets)
             File.WriteAllBytes(kapFile, out.ToArray())
         End Using
         Console.WriteLine("tif2bsb: wrote " & kapFile & ", " & width & "x" & height & ", " & palette.Count & " colours, " & depth & " bits")

@@ -5,8 +5,7 @@ Imports System.Reflection
 ''' <summary>
 ''' Test helper: shows a Form1 on the real display, calls its handlers, and answers the modal
 ''' dialogs they open from a Timer, one queued answer per dialog: a DialogResult for a message box
-''' or a folder dialog,
-''' a String for the file name of a file dialog.
+''' or a folder dialog, a String for the file name of a file dialog.
 ''' </summary>
 Public Class UI
     Implements IDisposable
@@ -26,7 +25,7 @@ Public Class UI
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
     End Sub
 
-''' <summary>Removes GraphicsMagick from the tests' own registry.</summary>
+    ''' <summary>Removes GraphicsMagick from the tests' own registry.</summary>
     Public Shared Sub ForgetGraphicsMagick()
         Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\GraphicsMagick", False)
     End Sub
