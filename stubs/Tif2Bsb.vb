@@ -39,12 +39,26 @@ Module Tif2Bsb
             pixels(i) = index(argb(i))
         Next
         Dim depth = 1
-        While (1 << depth) < If(colours > 0, colours, palette.Count + 1)
+        While depth < 7 AndAlso (1 << depth) < If(colours > 0, colours, palette.Count + 1)
             depth += 1
         End While
-        If depth > 7 OrElse palette.Count > (1 << depth) - 1 Then
-            Console.WriteLine("tif2bsb: " & imageFile & " has " & palette.Count & " colours, more than " & depth & " bits hold; nothing written")
-            Return 1
+        If palette.Count > (1 << depth) - 1 Then
+            ' Keeps the colours that the most pixels use; every other colour takes the nearest kept one.
+            Dim used(palette.Count) As Integer
+            For Each p In pixels
+                used(p) += 1
+            Next
+            Dim kept = Enumerable.Range(1, palette.Count).OrderByDescending(Function(i) used(i)).Take((1 << depth) - 1).ToList()
+            Dim map(palette.Count) As Integer
+            For i = 1 To palette.Count
+                Dim c = Color.FromArgb(palette(i - 1))
+                map(i) = Enumerable.Range(1, kept.Count).OrderBy(Function(k) Distance(c, Color.FromArgb(palette(kept(k - 1) - 1)))).First()
+            Next
+            Console.WriteLine("tif2bsb: " & imageFile & " has " & palette.Count & " colours, more than " & depth & " bits hold; the " & kept.Count & " most used are kept")
+            palette = kept.Select(Function(i) palette(i - 1)).ToList()
+            For i = 0 To pixels.Length - 1
+                pixels(i) = map(pixels(i))
+            Next
         End If
 
         Dim header As New List(Of String)
@@ -89,6 +103,11 @@ Module Tif2Bsb
         End Using
         Console.WriteLine("tif2bsb: wrote " & kapFile & ", " & width & "x" & height & ", " & palette.Count & " colours, " & depth & " bits")
         Return 0
+    End Function
+
+    ''' <summary>The squared RGB distance of two colours.</summary>
+    Private Function Distance(a As Color, b As Color) As Integer
+        Return (CInt(a.R) - b.R) ^ 2 + (CInt(a.G) - b.G) ^ 2 + (CInt(a.B) - b.B) ^ 2
     End Function
 
     ''' <summary>

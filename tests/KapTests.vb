@@ -85,6 +85,41 @@ Public Class KapTests
     End Sub
 
     <Fact>
+    Public Sub AnImageOfManyColoursMakesAKapOfAtMost127Colours()
+        Dim chartcal = Calibration("png", "many")
+        Using gradient As New Bitmap(200, 150)
+            For y = 0 To 149
+                For x = 0 To 199
+                    gradient.SetPixel(x, y, Color.FromArgb(x, y, (x + y) \ 2))
+                Next
+            Next
+            gradient.Save(Path.Combine(Folder, "many.png"), Imaging.ImageFormat.Png)
+        End Using
+        Ui.Click("btnOpenCal_Click", chartcal)
+        WaitForColours()
+        Assert.True(Ui.Form.UniqueColors > 128)
+
+        Ui.Form.chkbSaveTmpImage.Checked = True
+        Ui.Click("btnCreateKapFile_Click", Kap("many"))
+        Dim info = Tool("gdalinfo", """" & Kap("many") & """")
+        Assert.Contains("Size is 200, 150", info)
+        Assert.InRange(CInt(Text.RegularExpressions.Regex.Match(info, "RGB with (\d+) entries").Groups(1).Value), 1, 127)
+        Tool("gdal_translate", "-of PNG """ & Kap("many") & """ """ & Path.Combine(Folder, "kap.png") & """")
+        ' Only the least used of the converted image's 128 colours may move, onto a near one.
+        Using converted As New Bitmap(Path.Combine(Folder, "many.tif")), written As New Bitmap(Path.Combine(Folder, "kap.png"))
+            Dim moved = 0
+            For y = 0 To 149
+                For x = 0 To 199
+                    Dim a = converted.GetPixel(x, y), b = written.GetPixel(x, y)
+                    If a <> b Then moved += 1
+                    Assert.InRange(Math.Abs(CInt(a.R) - b.R) + Math.Abs(CInt(a.G) - b.G) + Math.Abs(CInt(a.B) - b.B), 0, 48)
+                Next
+            Next
+            Assert.InRange(moved, 0, 300)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AHeaderAndAPaletteTiffMakeTheKapWithoutConversion()
         Dim header = Path.Combine(Folder, "chart.hdr")
         File.WriteAllLines(header, {"VER/3.0", "BSB/NA=From header,NU=7", "REF/1,0,0,50.5,-1.5", "REF/2,59,39,50.4,-1.4"})
