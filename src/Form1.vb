@@ -53,6 +53,7 @@ Public Class Form1
         btnSaveFile.Enabled = False
         ClearPanHeader()
         ClearPanKap()
+        ClearPanTool()
         If GMPath <> "" Then
             GMInstalled = True
             Return
@@ -469,6 +470,7 @@ Public Class Form1
         chkbCustomPath.Checked = False
         chkbCustomFileName.Checked = False
         chkbCustomFileExtension.Checked = False
+        Extension = "hdr"
     End Sub
 
     Private Sub ClearPanKap()

@@ -62,6 +62,10 @@ Public Class HeaderTests
         Ui.Click("btnSaveFile_Click")
         Assert.Contains("BSB/NA=Harbour 222,NU=222", File.ReadAllLines(Path.Combine(custom, "harbour.txt")))
         Assert.Single(Directory.GetFiles(custom))
+
+        ' The next file (the header of one chart counts as unsaved), with the options not kept, is named .hdr again.
+        Ui.Click("btnHeaderInputFileDiag_Click", DialogResult.Yes, Calibration("444"))
+        Assert.Equal(Output("444.hdr"), Ui.Form.tbOutputFile.Text)
     End Sub
 
     <Fact>

@@ -27,6 +27,7 @@ Public Class ToolTests
 
     <Fact>
     Public Sub BothWritesATiffAndThenAPngWithTheKapsPixels()
+        Assert.False(Ui.Form.btnToolSaveImage.Enabled)
         Ui.Click("btnToolKapFile_Click", Kap)
         Assert.True(Ui.Form.btnToolSaveImage.Enabled)
         Ui.Form.rbtnToolBoth.Checked = True
