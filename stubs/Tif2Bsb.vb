@@ -48,14 +48,14 @@ Module Tif2Bsb
             For Each p In pixels
                 used(p) += 1
             Next
-            Dim kept = Enumerable.Range(1, palette.Count).OrderByDescending(Function(i) used(i)).Take((1 << depth) - 1).ToList()
+            Dim kept = Enumerable.Range(1, palette.Count).OrderByDescending(Function(i) used(i)).Take((1 << depth) - 1).Select(Function(i) Color.FromArgb(palette(i - 1))).ToList()
             Dim map(palette.Count) As Integer
             For i = 1 To palette.Count
                 Dim c = Color.FromArgb(palette(i - 1))
-                map(i) = Enumerable.Range(1, kept.Count).OrderBy(Function(k) Distance(c, Color.FromArgb(palette(kept(k - 1) - 1)))).First()
+                map(i) = Enumerable.Range(1, kept.Count).OrderBy(Function(k) Distance(c, kept(k - 1))).First()
             Next
             Console.WriteLine("tif2bsb: " & imageFile & " has " & palette.Count & " colours, more than " & depth & " bits hold; the " & kept.Count & " most used are kept")
-            palette = kept.Select(Function(i) palette(i - 1)).ToList()
+            palette = kept.Select(Function(k) k.ToArgb()).ToList()
             For i = 0 To pixels.Length - 1
                 pixels(i) = map(pixels(i))
             Next
