@@ -32,6 +32,7 @@ Public Class Form1
     Public HeaderType As String = ""
     Public IsInitialSelection As Boolean = True
     Public UniqueColors As Integer = 0
+    Public CountColors As Thread
     ''' <summary>
     ''' Looks up the named entry in the KFU_Strings resources of this assembly. ResourceManager
     ''' returns Nothing when the name is missing.
@@ -176,7 +177,10 @@ Public Class Form1
                     End While
                 Catch
                     MessageBox.Show(GetString("String9"))
+                    Me.Cursor = Cursors.Default
                     Exit Sub
+                Finally
+                    ChartcalFile.Close()
                 End Try
 
                 ' evaluate chart numbers
@@ -318,7 +322,9 @@ Public Class Form1
 
     Private Sub tbCustomFileName_Validating(sender As System.Object, e As System.ComponentModel.CancelEventArgs) Handles tbCustomFileName.Validating
         If tbCustomFileName.Text = "" Then
+            chkbCustomFileName.Checked = False
             tbCustomFileName.ReadOnly = True
+            TextMatch = TextMatchOrg
         ElseIf Not IsValidFilename(tbCustomFileName.Text) Then
             ' Validating is not cancelled here, so Validated still fires. Validated recomputes the
             ' output only for a valid name.
@@ -421,14 +427,17 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = CmdLine.StandardOutput
         Dim ReadStandardError As StreamReader = CmdLine.StandardError
-        ' Standard output is read to the end before WaitForExit. Otherwise a child that fills the
-        ' pipe buffer would block and the wait would never return.
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
+        ' Standard output is read to the end before WaitForExit, and standard error is drained
+        ' meanwhile. Otherwise a child that fills a pipe buffer would block and the wait would
+        ' never return.
         LogFileContent = ReadStandardOutput.ReadToEnd()
         CmdLine.WaitForExit()
         If Not CmdLine.HasExited Then
             CmdLine.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         CmdLine.Close()
         tbLog.AppendText(LogFileContent & vbCrLf)
@@ -480,6 +489,7 @@ Public Class Form1
         tbKapImgInfo.Clear()
         tbImageFile.Clear()
         If PictureBox2.Image IsNot Nothing Then
+            PictureBox2.Image.Dispose()
             PictureBox2.Image = New Bitmap(1, 1)
             PictureBox2.Size = PictureBox2.Image.Size
         End If
@@ -587,6 +597,7 @@ Public Class Form1
                     While ChartcalFile.Peek() <> -1
                         filecontent += ChartcalFile.ReadLine() + vbCrLf
                     End While
+                    ChartcalFile.Close()
 
                     ' FilterIndex is 1-based. Indices 1 and 2 are parsed as calibration files
                     ' (HeaderType "MC"). Any later index is taken as a ready-made BSB header and
@@ -716,6 +727,7 @@ Public Class Form1
             ' A different chart was chosen, so everything from the previous image is reset before
             ' the new chart's image is tried.
             If PictureBox2.Image IsNot Nothing Then
+                PictureBox2.Image.Dispose()
                 PictureBox2.Image = New Bitmap(1, 1)
                 PictureBox2.Size = PictureBox2.Image.Size
             End If
@@ -748,8 +760,11 @@ Public Class Form1
         Try
             ' Show image and image info
             Me.Cursor = Cursors.WaitCursor
-            ' Image.FromFile keeps the file open for as long as the image is in use.
+            ' Image.FromFile keeps the file open for as long as the image is in use, so the image
+            ' it replaces is disposed.
+            Dim OldImage As Image = PictureBox2.Image
             PictureBox2.Image = Image.FromFile(filename)
+            If OldImage IsNot Nothing Then OldImage.Dispose()
             tbImageFile.Text = filename
             TabControl1.Visible = True
             IsTiff = False
@@ -757,12 +772,11 @@ Public Class Form1
             IsPalette = False
             IsPseudoClass = False
             If GMInstalled Then
-                ' CountUniqueColors runs on its own thread and reads tbImageFile.Text, so the
-                ' filename must be set first, as it is above. UniqueColors keeps its previous
-                ' value until that thread finishes. btnCreateKapFile_Click uses whatever value it
-                ' holds at click time.
-                Dim CountColors As New Thread(AddressOf Me.CountUniqueColors)
-                CountColors.Start()
+                ' CountUniqueColors runs on its own thread with the filename it is given.
+                ' UniqueColors keeps its previous value until that thread finishes, and
+                ' btnCreateKapFile_Click waits for it.
+                CountColors = New Thread(AddressOf Me.CountUniqueColors)
+                CountColors.Start(filename)
                 GetImageInfo()
             End If
         Catch ex As Exception
@@ -800,12 +814,14 @@ Public Class Form1
         Dim info As String
         Dim ReadStandardOutput As StreamReader = Gmprocess.StandardOutput
         Dim ReadStandardError As StreamReader = Gmprocess.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         info = ReadStandardOutput.ReadToEnd()
         Gmprocess.WaitForExit()
         If Not Gmprocess.HasExited Then
             Gmprocess.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         Gmprocess.Close()
         tbKapImgInfo.AppendText(info)
@@ -827,8 +843,8 @@ Public Class Form1
         If match_4 <> "" Then IsDepth = True
     End Sub
 
-    Private Sub CountUniqueColors()
-        Dim filename As String = tbImageFile.Text
+    Private Sub CountUniqueColors(ByVal imageFile As Object)
+        Dim filename As String = CStr(imageFile)
         Dim Gmprocess As New Process
         Dim convertformat As String
         Dim arg As String = " identify -format %k "
@@ -844,17 +860,19 @@ Public Class Form1
         Gmprocess.Start()
         Dim Read_std As StreamReader = Gmprocess.StandardOutput
         Dim Read_err As StreamReader = Gmprocess.StandardError
+        Dim ReadErr As Tasks.Task(Of String) = Read_err.ReadToEndAsync()
         convertformat = Read_std.ReadToEnd()
         Gmprocess.WaitForExit()
         If Not Gmprocess.HasExited Then
             Gmprocess.Kill()
         End If
         Read_std.Close()
+        ReadErr.Wait()
         Read_err.Close()
         Gmprocess.Close()
-        ' gm identify -format %k prints the number of distinct colours, and CInt turns that text
-        ' into the count.
-        UniqueColors = CInt(convertformat)
+        ' gm identify -format %k prints the number of distinct colours, and that text is parsed
+        ' into the count. For an image gm cannot read it prints an error or nothing: the count is 0.
+        Integer.TryParse(convertformat, UniqueColors)
     End Sub
 
     Private Sub btnKapSavePath_Click(sender As System.Object, e As System.EventArgs)
@@ -894,6 +912,8 @@ Public Class Form1
                     '' Set mouse cursor and disable formular
                     Me.Enabled = False
                     Me.Cursor = Cursors.WaitCursor
+                    ' The colour count of the loaded image is read below, so its thread is waited for.
+                    If CountColors IsNot Nothing Then CountColors.Join()
                     ' Set process counter for progressbar
                     Dim NumberOfProcesses As Integer = 1
                     Dim NeedHdrConvert As Boolean = False
@@ -1050,12 +1070,14 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = CmdLine.StandardOutput
         Dim ReadStandardError As StreamReader = CmdLine.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         LogFileContent = ReadStandardOutput.ReadToEnd()
         CmdLine.WaitForExit()
         If Not CmdLine.HasExited Then
             CmdLine.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         CmdLine.Close()
         Return LogFileContent
@@ -1075,12 +1097,14 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = GM.StandardOutput
         Dim ReadStandardError As StreamReader = GM.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         LogFileContent = ReadStandardOutput.ReadToEnd()
         GM.WaitForExit()
         If Not GM.HasExited Then
             GM.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         GM.Close()
 
@@ -1103,12 +1127,14 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = CmdLine.StandardOutput
         Dim ReadStandardError As StreamReader = CmdLine.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         LogFileContent = ReadStandardOutput.ReadToEnd()
         CmdLine.WaitForExit()
         If Not CmdLine.HasExited Then
             CmdLine.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         CmdLine.Close()
 
@@ -1130,12 +1156,14 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = CmdLine.StandardOutput
         Dim ReadStandardError As StreamReader = CmdLine.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         LogFileContent = ReadStandardOutput.ReadToEnd()
         CmdLine.WaitForExit()
         If Not CmdLine.HasExited Then
             CmdLine.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         CmdLine.Close()
 
@@ -1157,12 +1185,14 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = CmdLine.StandardOutput
         Dim ReadStandardError As StreamReader = CmdLine.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         LogFileContent = ReadStandardOutput.ReadToEnd()
         CmdLine.WaitForExit()
         If Not CmdLine.HasExited Then
             CmdLine.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         CmdLine.Close()
 
@@ -1184,12 +1214,14 @@ Public Class Form1
         Dim LogFileContent As String
         Dim ReadStandardOutput As StreamReader = CmdLine.StandardOutput
         Dim ReadStandardError As StreamReader = CmdLine.StandardError
+        Dim ReadError As Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
         LogFileContent = ReadStandardOutput.ReadToEnd()
         CmdLine.WaitForExit()
         If Not CmdLine.HasExited Then
             CmdLine.Kill()
         End If
         ReadStandardOutput.Close()
+        ReadError.Wait()
         ReadStandardError.Close()
         CmdLine.Close()
 

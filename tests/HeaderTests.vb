@@ -64,11 +64,9 @@ Public Class HeaderTests
         Assert.Single(Directory.GetFiles(custom))
 
         ' The next file (the header of one chart counts as unsaved), with the options not kept, is named .hdr again.
-        ' The program still holds the first calibration open, so the next one is in another folder.
-        Dim nextFile = Path.Combine(Directory.CreateDirectory(Output("next")).FullName, "CHARTCAL.DIR")
-        File.WriteAllText(nextFile, "[444.png]" & vbCrLf)
-        Ui.Click("btnHeaderInputFileDiag_Click", DialogResult.Yes, nextFile)
-        Assert.Equal(Path.Combine(Output("next"), "444.hdr"), Ui.Form.tbOutputFile.Text)
+        File.WriteAllText(Output("CHARTCAL.DIR"), "[444.png]" & vbCrLf)
+        Ui.Click("btnHeaderInputFileDiag_Click", DialogResult.Yes, Output("CHARTCAL.DIR"))
+        Assert.Equal(Output("444.hdr"), Ui.Form.tbOutputFile.Text)
     End Sub
 
     <Fact>

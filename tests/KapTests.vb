@@ -141,6 +141,21 @@ Public Class KapTests
     End Sub
 
     <Fact>
+    Public Sub AnImageThatGraphicsMagickCannotReadIsShownWithNoColourCount()
+        Ui.Click("btnOpenCal_Click", Calibration("png", "cut"))
+        Ui.Form.CountColors.Join()
+        Assert.Equal(3, Ui.Form.UniqueColors)
+        ' Without its end chunk the PNG still shows, but GraphicsMagick reads no image from it.
+        Dim bytes = File.ReadAllBytes(Path.Combine(Folder, "cut.png"))
+        Dim broken = Path.Combine(Folder, "broken.png")
+        File.WriteAllBytes(broken, bytes.Take(bytes.Length - 12).ToArray())
+        Ui.Click("btnOpenImage_Click", broken)
+        Ui.Form.CountColors.Join()
+        Assert.Equal(broken, Ui.Form.tbImageFile.Text)
+        Assert.Equal(0, Ui.Form.UniqueColors)
+    End Sub
+
+    <Fact>
     Public Sub ACalibrationWithoutChartsShowsTheError()
         File.WriteAllText(Path.Combine(Folder, "CHARTCAL.DIR"), "no charts here" & vbCrLf)
         Ui.Click("btnOpenCal_Click", Path.Combine(Folder, "CHARTCAL.DIR"), DialogResult.OK)
