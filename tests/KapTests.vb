@@ -35,10 +35,7 @@ Public Class KapTests
     End Function
 
     Private Sub WaitForColours()
-        Dim waited = Stopwatch.StartNew()
-        While Ui.Form.UniqueColors = 0 AndAlso waited.Elapsed.TotalSeconds < 20
-            UI.Pump()
-        End While
+        Ui.Form.CountColors.Join()
     End Sub
 
     Private Function Kap(name As String) As String
@@ -143,14 +140,14 @@ Public Class KapTests
     <Fact>
     Public Sub AnImageThatGraphicsMagickCannotReadIsShownWithNoColourCount()
         Ui.Click("btnOpenCal_Click", Calibration("png", "cut"))
-        Ui.Form.CountColors.Join()
+        WaitForColours()
         Assert.Equal(3, Ui.Form.UniqueColors)
         ' Without its end chunk the PNG still shows, but GraphicsMagick reads no image from it.
         Dim bytes = File.ReadAllBytes(Path.Combine(Folder, "cut.png"))
         Dim broken = Path.Combine(Folder, "broken.png")
         File.WriteAllBytes(broken, bytes.Take(bytes.Length - 12).ToArray())
         Ui.Click("btnOpenImage_Click", broken)
-        Ui.Form.CountColors.Join()
+        WaitForColours()
         Assert.Equal(broken, Ui.Form.tbImageFile.Text)
         Assert.Equal(0, Ui.Form.UniqueColors)
     End Sub
