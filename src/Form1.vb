@@ -72,15 +72,15 @@ Public Class Form1
                 File.WriteAllBytes(TEMP + "GraphicsMagick-1.3.12-Q8-windows-dll.exe", My.Resources.GraphicsMagick_1_3_12_Q8_windows_dll)
             End If
 
-            Dim FirefoxSetup As New Process
-            FirefoxSetup.StartInfo.FileName = TEMP + "GraphicsMagick-1.3.12-Q8-windows-dll.exe"
-            FirefoxSetup.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-            FirefoxSetup.StartInfo.CreateNoWindow = False
-            FirefoxSetup.StartInfo.RedirectStandardInput = False
-            FirefoxSetup.StartInfo.RedirectStandardOutput = False
-            FirefoxSetup.StartInfo.RedirectStandardError = False
-            FirefoxSetup.StartInfo.UseShellExecute = True
-            FirefoxSetup.Start()
+            Dim GMSetup As New Process
+            GMSetup.StartInfo.FileName = TEMP + "GraphicsMagick-1.3.12-Q8-windows-dll.exe"
+            GMSetup.StartInfo.WindowStyle = ProcessWindowStyle.Normal
+            GMSetup.StartInfo.CreateNoWindow = False
+            GMSetup.StartInfo.RedirectStandardInput = False
+            GMSetup.StartInfo.RedirectStandardOutput = False
+            GMSetup.StartInfo.RedirectStandardError = False
+            GMSetup.StartInfo.UseShellExecute = True
+            GMSetup.Start()
             ' The form closes right after launching the installer, so GraphicsMagick is looked for
             ' again on the next start.
             Close()
