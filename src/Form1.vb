@@ -117,7 +117,7 @@ Public Class Form1
             sender.MousePosition.X <= MenuPos.X + rbtnKap.Width) And _
             (sender.MousePosition.Y >= MenuPos.Y And _
             sender.MousePosition.Y <= MenuPos.Y + rbtnKap.Height) Then
-            MessageBox.Show(GetString("String4"), "GraphicksMagic", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(GetString("String4"), "GraphicsMagick", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return
         End If
         If spcMain.SplitterDistance = 149 Then
