@@ -20,11 +20,11 @@ Public Class Form1
     ''' Evaluated once when the form is created. An empty string means GraphicsMagick was not found,
     ''' so an installation made later is seen only after a restart.
     ''' </summary>
-    Public GMPath As String = CStr(KFU_Header.SearchGraphicsMagick())
+    Public GMPath As String = KFU_Header.SearchGraphicsMagick()
     Public GMInstalled As Boolean = False
     Public OwnAppPath = (Path.GetDirectoryName(Application.ExecutablePath))
     Public UnsavedData As Boolean = False
-    Public ScaleFactor As Decimal = CDec(1)
+    Public ScaleFactor As Decimal = 1
     Public IsTiff As Boolean = False
     Public IsDepth As Boolean = False
     Public IsPalette As Boolean = False
@@ -212,7 +212,7 @@ Public Class Form1
                 tbInputFile.Text = filename
                 ' Computed before the single/multi branch. It depends on cobMCC already holding
                 ' the placeholder and the chart names.
-                Dim OutputFilePath As String = CStr(GetActualValues())
+                Dim OutputFilePath As String = GetActualValues()
                 Panel2.Enabled = True
                 UnsavedData = True
                 btnSaveFile.Enabled = True
@@ -258,7 +258,7 @@ Public Class Form1
         ' Moving focus to the panel takes it away from the custom text boxes, which runs their
         ' validation.
         panHeader.Focus()
-        tbOutputFile.Text = CStr(GetActualValues())
+        tbOutputFile.Text = GetActualValues()
     End Sub
 
     Private Sub btnSelectNewPath_Click(sender As System.Object, e As System.EventArgs) Handles btnSelectNewPath.Click
@@ -270,7 +270,7 @@ Public Class Form1
                 End If
                 Dim SelectedPath As String = .SelectedPath
                 tbCustomPath.Text = SelectedPath
-                tbOutputFile.Text = CStr(GetActualValues())
+                tbOutputFile.Text = GetActualValues()
             End If
         End With
     End Sub
@@ -282,7 +282,7 @@ Public Class Form1
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim SelectedPath As String = .SelectedPath
                     tbCustomPath.Text = SelectedPath
-                    tbOutputFile.Text = CStr(GetActualValues())
+                    tbOutputFile.Text = GetActualValues()
                 Else
                     chkbCustomPath.Checked = False
                 End If
@@ -292,7 +292,7 @@ Public Class Form1
             ' Reverts to the input file's folder, which was kept in FullPathOrg when the file was
             ' opened.
             FullPath = FullPathOrg
-            tbOutputFile.Text = CStr(GetActualValues())
+            tbOutputFile.Text = GetActualValues()
         End If
     End Sub
 
@@ -304,7 +304,7 @@ Public Class Form1
             tbCustomFileName.ReadOnly = True
             tbCustomFileName.Clear()
             TextMatch = TextMatchOrg
-            tbOutputFile.Text = CStr(GetActualValues())
+            tbOutputFile.Text = GetActualValues()
         End If
     End Sub
 
@@ -316,7 +316,7 @@ Public Class Form1
             tbCustomFileExtension.ReadOnly = True
             tbCustomFileExtension.Clear()
             Extension = "hdr"
-            tbOutputFile.Text = CStr(GetActualValues())
+            tbOutputFile.Text = GetActualValues()
         End If
     End Sub
 
@@ -336,7 +336,7 @@ Public Class Form1
     Private Sub tbCustomFileName_Validated(sender As Object, e As System.EventArgs) Handles tbCustomFileName.Validated
         ' Mono also validates this box when the form closes, before any file is open.
         If IsValidFilename(tbCustomFileName.Text) And Panel2.Enabled Then
-            tbOutputFile.Text = CStr(GetActualValues())
+            tbOutputFile.Text = GetActualValues()
         End If
     End Sub
 
@@ -354,7 +354,7 @@ Public Class Form1
     Private Sub tbCustomFileExtension_Validated(sender As Object, e As System.EventArgs) Handles tbCustomFileExtension.Validated
         ' Mono also validates this box when the form closes, before any file is open.
         If IsValidFilename(tbCustomFileExtension.Text) And Panel2.Enabled Then
-            tbOutputFile.Text = CStr(GetActualValues())
+            tbOutputFile.Text = GetActualValues()
         End If
     End Sub
 
@@ -844,7 +844,7 @@ Public Class Form1
     End Sub
 
     Private Sub CountUniqueColors(ByVal imageFile As Object)
-        Dim filename As String = CStr(imageFile)
+        Dim filename As String = imageFile
         Dim Gmprocess As New Process
         Dim convertformat As String
         Dim arg As String = " identify -format %k "
@@ -1274,7 +1274,7 @@ Public Class Form1
                 ' In "both" mode this handler runs twice. The button click (sender type name
                 ' "Button") saves the TIFF as Event_Source 3. The recursive call with Me as sender
                 ' then saves the PNG as Event_Source 4.
-                If sender.GetType.Name.ToString = "Button" Then
+                If sender.GetType.Name = "Button" Then
                     .Filter = GetString("String39")
                     .DefaultExt = "tif"
                     Event_Source = 3
