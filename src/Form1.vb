@@ -950,7 +950,6 @@ Public Class Form1
                     Dim TMP_IMGFILE As String = Path.GetFullPath(tbImageFile.Text)
                     Dim convertformat As String
                     Dim converttif As String
-                    Dim ExitCodeHdr As String
 
                     '' Start with conversion from mapcal to bsb and image conversion using GraphicsMagick
                     If NeedHdrConvert Then
@@ -970,7 +969,7 @@ Public Class Form1
                         Else
                             converttif = """" & TMP_CHARTCALFILE & """ -o """ & TMP_KAPSAVEPATH & MultiKapFile & ".hdr"""
                         End If
-                        ExitCodeHdr = CStr(MC2BSB(converttif))
+                        MC2BSB(converttif)
                         ' Later steps use the generated header in the save folder instead of the
                         ' file that was opened.
                         TMP_HDRFILE = TMP_KAPSAVEPATH & MultiKapFile & ".hdr"
@@ -996,7 +995,7 @@ Public Class Form1
                         ' Produces an 8-bit, LZW-compressed palette TIFF with TmpUniqueColors
                         ' entries, which is the form the image checks above accept.
                         convertformat = " convert -colorspace RGB -depth 8 -type Palette -colors " & TmpUniqueColors & " -compress LZW """ & tbImageFile.Text & """ """ & TMP_KAPSAVEPATH & filename & """"
-                        Dim ExitCodeImg As String = CStr(ConvertImageGM(convertformat))
+                        ConvertImageGM(convertformat)
                         TMP_IMGFILE = TMP_KAPSAVEPATH & filename
                     End If
 
@@ -1028,7 +1027,7 @@ Public Class Form1
                     ' Argument order for tif2bsb: the optional -c option, then header, image and
                     ' output KAP file.
                     converttif = converttif & """" & TMP_HDRFILE & """ """ & TMP_IMGFILE & """ """ & TMP_KAPFILE & """"
-                    Dim ExitCodeTif = CStr(TIF2BSB(converttif))
+                    TIF2BSB(converttif)
 
                     '' Remove temporary files
                     If NeedHdrConvert And Not chkbSaveTmpHdr.Checked Then
@@ -1294,16 +1293,12 @@ Public Class Form1
                     ' Define variable for bsb2tif & bsb2png syntax and result
                     Dim Syntax As String = ""
                     Syntax += """" & tbToolKapFile.Text & """ """ & .FileName & """"
-                    Dim Result_tif As String
-                    Dim Result_png As String
 
                     ' Save image
                     If Event_Source = 1 Or Event_Source = 3 Then
-                        Result_tif = CStr(BSB2TIF(Syntax))
-                        tbToolLog.AppendText(Result_tif & vbCrLf)
+                        tbToolLog.AppendText(BSB2TIF(Syntax) & vbCrLf)
                     ElseIf Event_Source = 2 Or Event_Source = 4 Then
-                        Result_png = CStr(BSB2PNG(Syntax))
-                        tbToolLog.AppendText(Result_png & vbCrLf)
+                        tbToolLog.AppendText(BSB2PNG(Syntax) & vbCrLf)
                     End If
                 End If
             Catch ex As Exception
