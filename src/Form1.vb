@@ -1372,10 +1372,10 @@ Public Class Form1
     Private Sub btnToolFixBSB_Click(sender As Object, e As System.EventArgs) Handles btnToolFixBSB.Click
         If File.Exists(tbToolFixKapFile.Text) Then
             ' The path is quoted, and the tool's output is shown to the user as returned.
-            Dim test As String = CStr(BSBFix("""" & tbToolFixKapFile.Text & """"))
+            Dim FixLog As String = BSBFix("""" & tbToolFixKapFile.Text & """")
             tbToolFixKapFile.Clear()
             btnToolFixBSB.Enabled = False
-            MessageBox.Show(test)
+            MessageBox.Show(FixLog)
         End If
     End Sub
 
