@@ -268,8 +268,7 @@ Public Class Form1
                 If chkbCustomPath.Checked = False Then
                     chkbCustomPath.Checked = True
                 End If
-                Dim SelectedPath As String = .SelectedPath
-                tbCustomPath.Text = SelectedPath
+                tbCustomPath.Text = .SelectedPath
                 tbOutputFile.Text = GetActualValues()
             End If
         End With
@@ -280,8 +279,7 @@ Public Class Form1
             With FolderBrowserDialog1
                 .Description = GetString("String12")
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    Dim SelectedPath As String = .SelectedPath
-                    tbCustomPath.Text = SelectedPath
+                    tbCustomPath.Text = .SelectedPath
                     tbOutputFile.Text = GetActualValues()
                 Else
                     chkbCustomPath.Checked = False
@@ -546,8 +544,7 @@ Public Class Form1
         If chkbCustomFileExtension.Checked And tbCustomFileExtension.Text IsNot Nothing Then
             Extension = tbCustomFileExtension.Text
         End If
-        Dim output As String = FullPath + TextMatch + "." + Extension
-        Return output
+        Return FullPath + TextMatch + "." + Extension
     End Function
 
     Private Function IsValidFilename(ByVal inputFileName As String)
@@ -641,7 +638,6 @@ Public Class Form1
                             ' in cobMultiKap_SelectedIndexChanged.
                             cobMultiKap.Items.Add(GetString("String27"))
                             cobMultiKap.SelectedIndex = 0
-                            Dim counter As Integer = arrayMcc.Length
                             For i As Integer = 1 To arrayMcc.Length - 1
                                 cobMultiKap.Items.Add(arrayMcc(i))
                             Next
@@ -1290,9 +1286,8 @@ Public Class Form1
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Me.Cursor = Cursors.WaitCursor
 
-                    ' Define variable for bsb2tif & bsb2png syntax and result
-                    Dim Syntax As String = ""
-                    Syntax += """" & tbToolKapFile.Text & """ """ & .FileName & """"
+                    ' Define variable for bsb2tif & bsb2png syntax
+                    Dim Syntax As String = """" & tbToolKapFile.Text & """ """ & .FileName & """"
 
                     ' Save image
                     If Event_Source = 1 Or Event_Source = 3 Then
