@@ -842,7 +842,7 @@ Public Class Form1
     Private Sub CountUniqueColors(ByVal imageFile As Object)
         Dim filename As String = imageFile
         Dim Gmprocess As New Process
-        Dim convertformat As String
+        Dim ColorCount As String
         Dim arg As String = " identify -format %k "
         arg = arg + """" + filename + """"
         Gmprocess.StartInfo.FileName = Path.Combine(GMPath, "gm.exe")
@@ -857,7 +857,7 @@ Public Class Form1
         Dim Read_std As StreamReader = Gmprocess.StandardOutput
         Dim Read_err As StreamReader = Gmprocess.StandardError
         Dim ReadErr As Tasks.Task(Of String) = Read_err.ReadToEndAsync()
-        convertformat = Read_std.ReadToEnd()
+        ColorCount = Read_std.ReadToEnd()
         Gmprocess.WaitForExit()
         If Not Gmprocess.HasExited Then
             Gmprocess.Kill()
@@ -868,7 +868,7 @@ Public Class Form1
         Gmprocess.Close()
         ' gm identify -format %k prints the number of distinct colours, and that text is parsed
         ' into the count. For an image gm cannot read it prints an error or nothing: the count is 0.
-        Integer.TryParse(convertformat, UniqueColors)
+        Integer.TryParse(ColorCount, UniqueColors)
     End Sub
 
     Private Sub btnKapSavePath_Click(sender As System.Object, e As System.EventArgs)
@@ -951,16 +951,16 @@ Public Class Form1
                     If NeedHdrConvert Then
                         KFU_PGB.lbProgress.Text = GetString("String31")
                         KFU_PGB.Refresh()
-                        Dim NumberOfMCC As Boolean = False
+                        Dim IsMultiKap As Boolean = False
                         Dim MultiKapFile As String
                         ' Create cmd parameter for single or multiple hdr files being converted
                         If cobMultiKap.Items.Count > 0 Then
                             MultiKapFile = cobMultiKap.SelectedItem.ToString
-                            NumberOfMCC = True
+                            IsMultiKap = True
                         Else
                             MultiKapFile = Path.GetFileNameWithoutExtension(listbImgFileNames.SelectedItem.ToString)
                         End If
-                        If NumberOfMCC Then
+                        If IsMultiKap Then
                             converttif = """" & TMP_CHARTCALFILE & """ -s " & MultiKapFile & " -o """ & TMP_KAPSAVEPATH & MultiKapFile & ".hdr"""
                         Else
                             converttif = """" & TMP_CHARTCALFILE & """ -o """ & TMP_KAPSAVEPATH & MultiKapFile & ".hdr"""
