@@ -1245,7 +1245,7 @@ Public Class Form1
     End Sub
 
     Private Sub btnToolSaveImage_Click(sender As System.Object, e As System.EventArgs) Handles btnToolSaveImage.Click
-        ' Define variable to handle BMPs
+        ' Which image this pass saves: 1 TIFF, 2 PNG, 3 and 4 the TIFF and the PNG of "both"
         Dim Event_Source As Integer = 0
 
         ' Define save file dialog
