@@ -326,7 +326,7 @@ Public Class Form1
         ElseIf Not IsValidFilename(tbCustomFileName.Text) Then
             ' Validating is not cancelled here, so Validated still fires. Validated recomputes the
             ' output only for a valid name.
-            MessageBox.Show(GetString("String13") & vbCrLf & GetString("String14") & vbCrLf & vbCrLf & GetString("String15") & vbCrLf & GetString("String16") & Convert.ToChar(34) & GetString("String17"), GetString("String18"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(GetString("String13") & vbCrLf & GetString("String14") & vbCrLf & vbCrLf & GetString("String15") & vbCrLf & GetString("String16") & ControlChars.Quote & GetString("String17"), GetString("String18"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             tbCustomFileName.Focus()
         End If
     End Sub
@@ -343,7 +343,7 @@ Public Class Form1
             chkbCustomFileExtension.Checked = False
             tbCustomFileExtension.ReadOnly = True
         ElseIf Not IsValidFilename(tbCustomFileExtension.Text) Then
-            MessageBox.Show(GetString("String13") & vbCrLf & GetString("String14") & vbCrLf & vbCrLf & GetString("String15") & vbCrLf & GetString("String16") & Convert.ToChar(34) & GetString("String17"), GetString("String18"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(GetString("String13") & vbCrLf & GetString("String14") & vbCrLf & vbCrLf & GetString("String15") & vbCrLf & GetString("String16") & ControlChars.Quote & GetString("String17"), GetString("String18"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             tbCustomFileExtension.SelectAll()
             tbCustomFileExtension.Focus()
         End If
@@ -550,7 +550,7 @@ Public Class Form1
     Private Function IsValidFilename(ByVal inputFileName As String)
         ' The character class rejects \ / : * ? " < > |. An empty string has no such character, so
         ' it counts as valid.
-        Dim match As Match = Regex.Match(inputFileName, "[\\\/\:\*\?\" + Convert.ToChar(34) + "\<\>\|]")
+        Dim match As Match = Regex.Match(inputFileName, "[\\\/\:\*\?\" + ControlChars.Quote + "\<\>\|]")
         Return (Not match.Success) 'Returns true if no invalid characters are found
     End Function
 
