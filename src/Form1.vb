@@ -672,8 +672,7 @@ Public Class Form1
             End If
             Try
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    Dim filename As String = .FileName
-                    LoadImagePicBox2(filename)
+                    LoadImagePicBox2(.FileName)
                 End If
             Catch ex As Exception
                 MsgBox(GetString("Msg_Error") & ex.Message)
@@ -878,10 +877,8 @@ Public Class Form1
             .DefaultExt = "kap"
             .CreatePrompt = False
             .OverwritePrompt = True
-            Dim InitialDirectory As String = Path.GetDirectoryName(tbHeaderFile.Text)
-            .InitialDirectory = InitialDirectory
-            Dim Initialname As String = Path.GetFileNameWithoutExtension(tbImageFile.Text)
-            .FileName = Initialname
+            .InitialDirectory = Path.GetDirectoryName(tbHeaderFile.Text)
+            .FileName = Path.GetFileNameWithoutExtension(tbImageFile.Text)
             Try
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim filename As String = .FileName
@@ -899,10 +896,8 @@ Public Class Form1
             .DefaultExt = "kap"
             .CreatePrompt = False
             .OverwritePrompt = True
-            Dim InitialDirectory As String = Path.GetDirectoryName(tbHeaderFile.Text)
-            .InitialDirectory = InitialDirectory
-            Dim Initialname As String = Path.GetFileNameWithoutExtension(tbImageFile.Text)
-            .FileName = Initialname
+            .InitialDirectory = Path.GetDirectoryName(tbHeaderFile.Text)
+            .FileName = Path.GetFileNameWithoutExtension(tbImageFile.Text)
             Try
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     '' Set mouse cursor and disable formular
@@ -1231,8 +1226,7 @@ Public Class Form1
             Try
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ClearPanTool_Kap2Img()
-                    Dim filename As String = .FileName
-                    tbToolKapFile.Text = filename
+                    tbToolKapFile.Text = .FileName
                     btnToolSaveImage.Enabled = True
 
                 End If
@@ -1251,10 +1245,8 @@ Public Class Form1
         ' Define save file dialog
         With SaveFileDialog1
             ' Get input directory and file name
-            Dim SaveFileDirectory As String = Path.GetDirectoryName(tbToolKapFile.Text)
-            .InitialDirectory = SaveFileDirectory
-            Dim Initialname As String = Path.GetFileNameWithoutExtension(tbToolKapFile.Text)
-            .FileName = Initialname
+            .InitialDirectory = Path.GetDirectoryName(tbToolKapFile.Text)
+            .FileName = Path.GetFileNameWithoutExtension(tbToolKapFile.Text)
 
             ' Set file filters for output file type (tif is default)
             If rbtnToolTiff.Checked Then
@@ -1352,8 +1344,7 @@ Public Class Form1
             .FileName = ""
             Try
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    Dim filename As String = .FileName
-                    tbToolFixKapFile.Text = filename
+                    tbToolFixKapFile.Text = .FileName
                     btnToolFixBSB.Enabled = True
                 End If
             Catch ex As Exception
